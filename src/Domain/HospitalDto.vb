@@ -1,0 +1,5 @@
+Namespace Cylaza.Mediware.CAS.Domain
+    ''' <summary>A row of the HOSPITAL table.</summary>
+    Public Class HospitalDto
+    End Class
+End Namespace
