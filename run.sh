@@ -59,6 +59,7 @@ test)
     build tests/Tests.vbproj
     dir=$(mktemp -d)
     cp -r web "$dir/web"
+    mkdir -p "$dir/web/App_Data"
     rm -f "$dir"/web/App_Data/*
     sqlite3 "$dir/web/App_Data/portal.db" < db/schema.sql
     rc=0
