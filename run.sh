@@ -3,7 +3,6 @@
 set -e
 cd "$(dirname "$0")"
 root=$(pwd)
-export MONO_IOMAP=all
 
 build() {
     dotnet build "$1" -v q -nologo
