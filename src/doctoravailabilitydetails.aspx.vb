@@ -340,8 +340,8 @@ Public Class PP_DoctorAvailabilityDetails
                     ' before LoadSettings, which reads Session("HoCode").
                     Session("HoCode") = cmbHospital.SelectedValue
                     Dim _portUserdto As PortalUserDto = New PortalUserBLL().ValidateAndInsertUser(Session("Uname").ToString().Trim, Session("Pwd").ToString.Trim)
-                    ' A PunCode of 0 leaves the session user keys and the list unchanged, while
-                    ' Session("HoCode") keeps the new value.
+                    ' A PunCode of 0 leaves the session user keys and the list unchanged, and
+                    ' Session("HoCode") goes back to the hospital the user was validated for.
                     If _portUserdto.PunCode <> 0 Then
                         Session.Add("PortalUserCode", _portUserdto.PunCode)
                         Session.Add("PortalUserCode", _portUserdto.PunCode)
@@ -371,6 +371,8 @@ Public Class PP_DoctorAvailabilityDetails
                             FillRepeater(_dt)
                         End If
 
+                    Else
+                        Session("HoCode") = _HoCode
                     End If
 
                 Else

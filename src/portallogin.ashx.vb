@@ -13,7 +13,9 @@ Public Class PP_PortalLogin
     Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
         Dim Session = context.Session
         Dim _form = context.Request.Form
-        ' ValidateAndInsertUser looks the user up at the hospital in Session("HoCode").
+        ' ValidateAndInsertUser looks the user up at the hospital in Session("HoCode"); a wrong user
+        ' puts back the hospital of the last sign-in.
+        Dim _HoCode As String = Session("HoCode")
         Session("HoCode") = _form("HoCode")
         Dim _portUserdto As PortalUserDto = New PortalUserBLL().ValidateAndInsertUser(_form("Uname"), _form("Pwd"))
         If _portUserdto.PunCode <> 0 Then
@@ -26,6 +28,7 @@ Public Class PP_PortalLogin
             Session("Balance") = _portUserdto.Balance
             context.Response.Redirect("DoctorAvailabilityDetails.aspx", False)
         Else
+            Session("HoCode") = _HoCode
             context.Response.Write("Wrong user name or password.")
         End If
     End Sub

@@ -9,10 +9,12 @@ Public Class JobTests
 
     <Fact>
     Public Sub SignInSetsTheSessionAndOpensThePage()
-        Assert.Contains("Wrong user name or password", Browser.SignedIn("B", "amy", "wrong").Html)
-        Dim html = Browser.SignedIn("B", "amy").Html
-        Assert.Equal("B", Selected(html, "cmbHospital"))
-        Assert.Equal({"Cid"}, Doctors(html))
+        Dim b = Browser.SignedIn("B", "amy")
+        Assert.Equal("B", Selected(b.Html, "cmbHospital"))
+        Assert.Equal({"Cid"}, Doctors(b.Html))
+        ' A wrong sign-in keeps the hospital of the last right one.
+        Assert.Contains("Wrong user name or password", b.Open("PortalLogin.ashx", New Dictionary(Of String, String) From {{"HoCode", "A"}, {"Uname", "amy"}, {"Pwd", "wrong"}}))
+        Assert.Equal({"Cid"}, Doctors(b.Open("DoctorAvailabilityDetails.aspx")))
     End Sub
 
     <Fact>
@@ -61,6 +63,8 @@ Public Class JobTests
         Sql("UPDATE PORTAL_USER SET PUN_PASSWORD = 'changed'")
         Try
             Assert.Equal({"Ann", "Bob"}, Doctors(b.PostBack("cmbHospital", "cmbHospital", "B")))
+            ' ... and the session keeps the hospital the user was validated for.
+            Assert.Equal({"Ann", "Bob"}, Doctors(b.Open("DoctorAvailabilityDetails.aspx")))
         Finally
             Sql("UPDATE PORTAL_USER SET PUN_PASSWORD = @p0", Secret)
         End Try
